@@ -305,10 +305,10 @@ Public Class GUI
             SetLabelText(lblStatus, "Patching ...")
 
 
-            ' The append argument is True, so an existing LECD3D.dll or Patch.zip is extended
-            ' rather than replaced.
-            My.Computer.FileSystem.WriteAllBytes(Zielverzeichnis & "\LECD3D.dll", My.Resources.LecD3d, True)
-            My.Computer.FileSystem.WriteAllBytes(Zielverzeichnis & "\Patch.zip", My.Resources.Outlaws_Patch_2_0_0, True)
+            ' The append argument is False, so an existing LECD3D.dll or Patch.zip is replaced
+            ' rather than extended.
+            My.Computer.FileSystem.WriteAllBytes(Zielverzeichnis & "\LECD3D.dll", My.Resources.LecD3d, False)
+            My.Computer.FileSystem.WriteAllBytes(Zielverzeichnis & "\Patch.zip", My.Resources.Outlaws_Patch_2_0_0, False)
 
             ' This message box blocks the worker until it is closed, so the shortcut step waits
             ' for the user.

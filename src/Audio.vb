@@ -1,0 +1,5 @@
+Module Audio
+
+    Public Plays As Boolean
+
+End Module

@@ -1,0 +1,3 @@
+Public Class Init
+
+End Class
