@@ -14,7 +14,7 @@ Module Program
     ''' Runs the program's own start (application framework, splash Init, main form GUI) and waits
     ''' until GUI has faded in and Init is closed.
     ''' </summary>
-    Public Function Start() As Outlaws_NGI.GUI
+    Public Sub Start()
         Dim Registry As String = Path.Combine(Path.GetTempPath(), "outlawsngi-tests-registry")
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Registry)
         Directory.CreateDirectory(Path.Combine(Registry, "LocalMachine", "software", "wow6432node"))
@@ -33,8 +33,7 @@ Module Program
                     Return Gui IsNot Nothing AndAlso Gui.lblStatus.IsHandleCreated AndAlso OnUi(Function() Gui.Opacity >= 0.95) AndAlso
                         OpenForm(Function(Open) Open.Name = "Init" AndAlso Not Open.IsDisposed) Is Nothing
                 End Function)
-        Return Gui
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Mono's Windows Forms posts the end of a run to the first thread that showed a window, so
@@ -122,23 +121,16 @@ Module Program
     End Function
 
     ''' <summary>
-    ''' Waits for the open, unanswered message box whose text begins with Text.
+    ''' Waits for the open, unanswered message box whose text begins with Text and answers it.
     ''' </summary>
-    Public Function Shown(ByVal Text As String) As Form
+    Public Sub Answer(ByVal Text As String, ByVal Result As DialogResult)
         Dim Box As Form = Nothing
         WaitFor(Function()
                     Box = OpenForm(Function(Open) Open.GetType().Name = "MessageBoxForm" AndAlso Open.Controls(0).IsHandleCreated AndAlso Open.DialogResult = DialogResult.None AndAlso
                         CStr(Open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Open)).StartsWith(Text))
                     Return Box IsNot Nothing
                 End Function)
-        Return Box
-    End Function
-
-    ''' <summary>
-    ''' Waits for the message box whose text begins with Text and answers it with Result.
-    ''' </summary>
-    Public Sub Answer(ByVal Text As String, ByVal Result As DialogResult)
-        Close(Shown(Text), Result)
+        Close(Box, Result)
     End Sub
 
     ''' <summary>
