@@ -84,7 +84,7 @@ Public Class JobTests
         Try
             Start()
             Ui(Sub() Gui.txtZiel.Text = "/Q/Games/Outlaws")
-            WaitFor(Function() OnUi(Function() Gui.lblSpeicher.Text) = "Free space: 0.02 Gb")
+            WaitFor(Function() OnUi(Function() Gui.lblSpeicher.Text) = "Free space: " & 0.02D & " Gb")
             Assert.Equal(Color.LightPink, OnUi(Function() Gui.lblSpeicher.ForeColor))
             Host("mount", "-o remount,size=2g /Q")
             WaitFor(Function() OnUi(Function() Gui.lblSpeicher.Text) = "Free space: 2 Gb")
