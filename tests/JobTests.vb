@@ -163,6 +163,17 @@ Public Class JobTests
 
 #Region "Install"
 
+    ''' <summary>
+    ''' Installs from Disc into the typed Target with the Start button.
+    ''' </summary>
+    Private Shared Sub Install(ByVal Disc As String, ByVal Target As String)
+        Ui(Sub()
+               Gui.Quellverzeichnis = Disc
+               Gui.txtZiel.Text = Target
+               Gui.btnStart.PerformClick()
+           End Sub)
+    End Sub
+
     <Fact>
     Public Sub Job8_StartInstallsTheGameAndMakesTheChosenShortcuts()
         Dim Disc As String = NewFolder()
@@ -182,12 +193,8 @@ Public Class JobTests
         Start()
         ' Twice into the same folder: first without shortcuts, then with them.
         For Each WithShortcuts In {False, True}
-            Ui(Sub()
-                   Gui.Quellverzeichnis = Disc
-                   Gui.txtZiel.Text = Target
-                   Gui.lblDesktop.Checked = WithShortcuts
-                   Gui.btnStart.PerformClick()
-               End Sub)
+            Ui(Sub() Gui.lblDesktop.Checked = WithShortcuts)
+            Install(Disc, Target)
             Answer("Extract the 'Patch.zip'", DialogResult.OK)
             WaitFor(Function() OnUi(Function() Gui.lblStatus.Text = "Finished!" AndAlso Not Gui.Wizard.IsBusy))
             Assert.Equal(WithShortcuts, File.Exists(Shortcuts(0)))
@@ -215,11 +222,7 @@ Public Class JobTests
         Directory.CreateDirectory(Path.Combine(Disc, "OUTLAWS"))
         Start()
         Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Wow6432Node", False)
-        Ui(Sub()
-               Gui.Quellverzeichnis = Disc
-               Gui.txtZiel.Text = Path.Combine(NewFolder(), "Outlaws")
-               Gui.btnStart.PerformClick()
-           End Sub)
+        Install(Disc, Path.Combine(NewFolder(), "Outlaws"))
         Answer("An error occurred during the installation process", DialogResult.OK)
         Assert.True(Ended())
     End Sub
@@ -244,11 +247,7 @@ Public Class JobTests
         Host("mkfifo", Reading)
         Dim Target As String = Path.Combine(NewFolder(), "Outlaws")
         Start()
-        Ui(Sub()
-               Gui.Quellverzeichnis = Disc
-               Gui.txtZiel.Text = Target
-               Gui.btnStart.PerformClick()
-           End Sub)
+        Install(Disc, Target)
         WaitFor(Function() OnUi(Function() Gui.lblStatus.Text) = "Preparing ...")
         Const Question As String = "Setup hasn't finished yet. Do you really want to abort the installation?"
 
