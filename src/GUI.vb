@@ -125,8 +125,11 @@ Public Class GUI
 
                         Wizard.CancelAsync()
                         Wizard.Dispose()
-
-                        System.IO.Directory.Delete(Zielverzeichnis)
+                        ' The worker stops at its next block of the copy; the folder is deleted once it has.
+                        Do While Wizard.IsBusy
+                            Application.DoEvents()
+                        Loop
+                        System.IO.Directory.Delete(Zielverzeichnis, True)
                         Application.Exit()
                     Else
                         MessageBox.Show("In the meantime the installation has been completed. Too late!")
@@ -247,35 +250,35 @@ Public Class GUI
             SetLabelText(lblStatus, "Preparing ...")
             For Each Dateipfad In My.Computer.FileSystem.GetFiles(Quellverzeichnis & "\OUTLAWS")
                 Dateiname = System.IO.Path.GetFileName(Dateipfad)
-                Dim Stream_Source As New FileStream(Dateipfad, FileMode.Open, FileAccess.Read, FileShare.Read)
-                ' FileMode.Create overwrites a file of the same name in the target.
-                Dim Stream_Destination As New FileStream(Zielverzeichnis & "\" & Dateiname, FileMode.Create)
-                Dim llength As Long = Stream_Source.Length
-                Dim tread As Long = 0
-                ' The upper bound is 2048, so the buffer holds 2049 bytes.
-                n = New Byte(2048) {}
-                Dim progress As Integer
-                Do
-                    progress = Stream_Source.Read(n, 0, n.Length)
-                    Stream_Destination.Write(n, 0, progress)
-                    tread += progress
-                    SetLabelText(lblStatus, "Copying ... " & Dateiname.ToString)
-                    Application.DoEvents()
-                Loop While llength <> tread
-                Dim InfoOrigin As System.IO.FileInfo
-                Dim InfoCopy As System.IO.FileInfo
-                InfoOrigin = New System.IO.FileInfo(Dateipfad)
-                InfoCopy = New System.IO.FileInfo(Zielverzeichnis & "\" & Dateiname)
-                ' The streams are closed before LastWriteTime is set, so the write on close can't
-                ' replace the copied time.
-                Stream_Source.Close()
-                Stream_Destination.Close()
-                InfoCopy.LastWriteTime = InfoOrigin.LastWriteTime
+                Using Stream_Source As New FileStream(Dateipfad, FileMode.Open, FileAccess.Read, FileShare.Read)
+                    ' FileMode.Create overwrites a file of the same name in the target.
+                    Using Stream_Destination As New FileStream(Zielverzeichnis & "\" & Dateiname, FileMode.Create)
+                        Dim llength As Long = Stream_Source.Length
+                        Dim tread As Long = 0
+                        ' The upper bound is 2048, so the buffer holds 2049 bytes.
+                        n = New Byte(2048) {}
+                        Dim progress As Integer
+                        Do
+                            If Wizard.CancellationPending Then Exit Sub
+                            progress = Stream_Source.Read(n, 0, n.Length)
+                            Stream_Destination.Write(n, 0, progress)
+                            tread += progress
+                            SetLabelText(lblStatus, "Copying ... " & Dateiname.ToString)
+                            Application.DoEvents()
+                        Loop While llength <> tread
+                        Dim InfoOrigin As System.IO.FileInfo
+                        Dim InfoCopy As System.IO.FileInfo
+                        InfoOrigin = New System.IO.FileInfo(Dateipfad)
+                        InfoCopy = New System.IO.FileInfo(Zielverzeichnis & "\" & Dateiname)
+                        ' The streams are closed before LastWriteTime is set, so the write on close can't
+                        ' replace the copied time.
+                        Stream_Source.Close()
+                        Stream_Destination.Close()
+                        InfoCopy.LastWriteTime = InfoOrigin.LastWriteTime
+                    End Using
+                End Using
                 Application.DoEvents()
             Next
-            ' Raises Wizard_ProgressChanged, which marks setup finished and stops the Status
-            ' timer. This happens right after the copy, before the registry and patch steps.
-            Wizard.ReportProgress(1)
 
             SetLabelText(lblStatus, "Setting file attributes ...")
             ' Resets attributes such as read-only on every file under the target, including
@@ -320,6 +323,9 @@ Public Class GUI
                 Setup.crtVerknuepfung(Zielverzeichnis & "\OLWIN.exe", Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), "Outlaws", Zielverzeichnis)
                 Setup.crtVerknuepfung(Zielverzeichnis & "\OLCFG.exe", Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), "Outlaws konfigurieren", Zielverzeichnis)
             End If
+            ' Raises Wizard_ProgressChanged, which marks setup finished and stops the Status
+            ' timer, once every step is done.
+            Wizard.ReportProgress(1)
         Catch ex As Exception
             ' Files and keys written before the error stay in place when the application exits.
             MsgBox("An error occurred during the installation process: " & ex.Message)
@@ -332,7 +338,7 @@ Public Class GUI
     End Sub
 
     ''' <summary>
-    ''' Called once, by ReportProgress after the file copy.
+    ''' Called once, by ReportProgress after the last install step.
     ''' </summary>
     Private Sub Wizard_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles Wizard.ProgressChanged
         Status.Stop()

@@ -195,6 +195,13 @@ Public Class JobTests
         For Each WithShortcuts In {False, True}
             Ui(Sub() Gui.lblDesktop.Checked = WithShortcuts)
             Install(Disc, Target)
+            If Not WithShortcuts Then
+                ' Setup has not finished while it patches: the exit picture asks first.
+                WaitFor(Function() OnUi(Function() Gui.lblStatus.Text) = "Patching ...")
+                Raise(Gui.pbExit, "OnClick", EventArgs.Empty)
+                Answer("Setup hasn't finished yet.", DialogResult.No)
+                Answer("Cool!", DialogResult.OK)
+            End If
             Answer("Extract the 'Patch.zip'", DialogResult.OK)
             WaitFor(Function() OnUi(Function() Gui.lblStatus.Text = "Finished!" AndAlso Not Gui.Wizard.IsBusy))
             Assert.Equal(WithShortcuts, File.Exists(Shortcuts(0)))
@@ -239,38 +246,45 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job9_DuringSetupTheExitPictureAsksAndOnYesDeletesTheTargetAndEnds()
-        ' A disc whose game file is still being read: the copy waits for it, so setup is running.
+    Public Sub Job9_DuringSetupTheExitPictureAsksAndOnYesStopsTheCopyDeletesTheTargetAndEnds()
+        ' A game file of 4 Gb, more than the copy gets through during the test, onto a drive of 1 Gb.
         Dim Disc As String = NewFolder()
-        Dim Reading As String = Path.Combine(Disc, "OUTLAWS", "OLWIN.EXE")
-        Directory.CreateDirectory(Path.GetDirectoryName(Reading))
-        Host("mkfifo", Reading)
-        Dim Target As String = Path.Combine(NewFolder(), "Outlaws")
-        Start()
-        Install(Disc, Target)
-        WaitFor(Function() OnUi(Function() Gui.lblStatus.Text) = "Preparing ...")
-        Const Question As String = "Setup hasn't finished yet. Do you really want to abort the installation?"
+        Directory.CreateDirectory(Path.Combine(Disc, "OUTLAWS"))
+        Using Large As New FileStream(Path.Combine(Disc, "OUTLAWS", "OUTLAWS.LAB"), FileMode.Create)
+            Large.SetLength(4L << 30)
+        End Using
+        Dim Drive As String = NewFolder()
+        Host("mount", "-t tmpfs -o size=1g outlawsngi-target " & Drive)
+        Dim Target As String = Path.Combine(Drive, "Outlaws")
+        ' A folder mounted in the target, which can't be deleted while it is.
+        Dim Mounted As String = Path.Combine(Target, "Mounted")
+        Directory.CreateDirectory(Mounted)
+        Host("mount", "--bind " & NewFolder() & " " & Mounted)
+        Try
+            Start()
+            Install(Disc, Target)
+            WaitFor(Function() OnUi(Function() Gui.lblStatus.Text) = "Copying ... OUTLAWS.LAB")
+            Const Question As String = "Setup hasn't finished yet. Do you really want to abort the installation?"
 
-        Raise(Gui.pbExit, "OnClick", EventArgs.Empty)
-        Answer(Question, DialogResult.No)
-        Answer("Cool!", DialogResult.OK)
+            Raise(Gui.pbExit, "OnClick", EventArgs.Empty)
+            Answer(Question, DialogResult.No)
+            Answer("Cool!", DialogResult.OK)
 
-        ' A target folder that can't be deleted keeps the window open.
-        File.WriteAllText(Path.Combine(Target, "kept"), "")
-        Raise(Gui.pbExit, "OnClick", EventArgs.Empty)
-        Answer(Question, DialogResult.Yes)
-        Assert.True(OnUi(Function() Gui.Visible))
-        Assert.True(Directory.Exists(Target))
+            ' Yes stops the copy; a target folder that can't be deleted keeps the window open.
+            Raise(Gui.pbExit, "OnClick", EventArgs.Empty)
+            Answer(Question, DialogResult.Yes)
+            WaitFor(Function() Not Gui.Wizard.IsBusy)
+            Assert.True(OnUi(Function() Gui.Visible))
+            Assert.True(Directory.Exists(Target))
 
-        File.Delete(Path.Combine(Target, "kept"))
-        Raise(Gui.pbExit, "OnClick", EventArgs.Empty)
-        Answer(Question, DialogResult.Yes)
-        Assert.True(Ended())
-        Assert.False(Directory.Exists(Target))
-
-        ' The disc answers at last; the copy finds its target gone.
-        Host("cp", "/dev/null " & Reading)
-        Answer("An error occurred during the installation process", DialogResult.OK)
+            Host("umount", Mounted)
+            Raise(Gui.pbExit, "OnClick", EventArgs.Empty)
+            Answer(Question, DialogResult.Yes)
+            Assert.True(Ended())
+            Assert.False(Directory.Exists(Target))
+        Finally
+            Host("umount", "-R -l " & Drive)
+        End Try
     End Sub
 
     <Fact>
