@@ -25,7 +25,7 @@ Public Class GUI
 
 #Region "Fensterzieher"
 
-    Private Sub Form1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
+    Private Sub GUI_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         ' Location speichern
         If e.Button = System.Windows.Forms.MouseButtons.Left Then
             MausLocation = e.Location
@@ -33,7 +33,7 @@ Public Class GUI
     End Sub
 
     Private MausLocation As Point
-    Private Sub Form1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub GUI_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         If e.Button = System.Windows.Forms.MouseButtons.Left Then
             ' Moves the form by the cursor's offset from the point pressed. Pressed at (10,10) and
             ' now at (15,12), the form moves 5 right and 2 down.
@@ -193,7 +193,7 @@ Public Class GUI
         Zielverzeichnis = txtZiel.Text
     End Sub
 
-    Private Sub browse_button_Click(sender As Object, e As EventArgs) Handles btnBrowse.Click
+    Private Sub btnBrowse_Click(sender As Object, e As EventArgs) Handles btnBrowse.Click
         If Ordner.ShowDialog() = DialogResult.OK Then
             Me.txtZiel.Text = Ordner.SelectedPath
             Zielverzeichnis = Ordner.SelectedPath
@@ -349,7 +349,7 @@ Public Class GUI
     End Sub
 #End Region
 
-    Private Sub continue_button_Click(sender As Object, e As EventArgs) Handles btnStart.Click
+    Private Sub btnStart_Click(sender As Object, e As EventArgs) Handles btnStart.Click
         Setup.Start()
     End Sub
 
