@@ -245,7 +245,7 @@ Public Class GUI
 
         Try
             Dim Dateiname As String
-            Dim n As Byte()
+            Dim buffer As Byte()
 
             SetLabelText(lblStatus, "Preparing ...")
             For Each Dateipfad In My.Computer.FileSystem.GetFiles(Quellverzeichnis & "\OUTLAWS")
@@ -254,18 +254,18 @@ Public Class GUI
                     ' FileMode.Create overwrites a file of the same name in the target.
                     Using Stream_Destination As New FileStream(Zielverzeichnis & "\" & Dateiname, FileMode.Create)
                         Dim llength As Long = Stream_Source.Length
-                        Dim tread As Long = 0
+                        Dim totalRead As Long = 0
                         ' The upper bound is 2048, so the buffer holds 2049 bytes.
-                        n = New Byte(2048) {}
-                        Dim progress As Integer
+                        buffer = New Byte(2048) {}
+                        Dim bytesRead As Integer
                         Do
                             If Wizard.CancellationPending Then Exit Sub
-                            progress = Stream_Source.Read(n, 0, n.Length)
-                            Stream_Destination.Write(n, 0, progress)
-                            tread += progress
+                            bytesRead = Stream_Source.Read(buffer, 0, buffer.Length)
+                            Stream_Destination.Write(buffer, 0, bytesRead)
+                            totalRead += bytesRead
                             SetLabelText(lblStatus, "Copying ... " & Dateiname.ToString)
                             Application.DoEvents()
-                        Loop While llength <> tread
+                        Loop While llength <> totalRead
                         Dim InfoOrigin As System.IO.FileInfo
                         Dim InfoCopy As System.IO.FileInfo
                         InfoOrigin = New System.IO.FileInfo(Dateipfad)
