@@ -74,12 +74,12 @@ Public Class GUI
     Private Sub GUI_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Refresh()
         Me.Opacity = 0
-        Me.DoubleBuffered() = True
+        Me.DoubleBuffered = True
 
         styOpacitySrt.Enabled = True
         lblGame.Text = Spielname & " # " & Version
         lblWelcome.Text = "Hi " & Environment.UserName & "!"
-        txtZiel.Text = Zielverzeichnis.ToString
+        txtZiel.Text = Zielverzeichnis
         lblText.Text = "Welcome to the " & Spielname & " setup program. This new installation wizard is fully compatible with Windows 64-bit computers and also contains every available Update for the game."
 
         Ordner.Description = "Select a directory where you want to install " & Spielname
@@ -117,7 +117,7 @@ Public Class GUI
             If HasFinished = True Then
                 Application.Exit()
             Else
-                Dim result As Integer = MessageBox.Show("Setup hasn't finished yet. Do you really want to abort the installation?", "Are you sure?", MessageBoxButtons.YesNo)
+                Dim result As DialogResult = MessageBox.Show("Setup hasn't finished yet. Do you really want to abort the installation?", "Are you sure?", MessageBoxButtons.YesNo)
                 If result = DialogResult.No Then
                     MessageBox.Show("Cool!")
                 ElseIf result = DialogResult.Yes Then
@@ -224,7 +224,7 @@ Public Class GUI
     ''' <summary>
     ''' Label is only used for the InvokeRequired test. The text always goes to lblStatus.
     ''' </summary>
-    Sub SetLabelText(ByVal Label As label, ByVal Text As String)
+    Sub SetLabelText(ByVal Label As Label, ByVal Text As String)
         If Label.InvokeRequired Then
             'If we are not on the UI thread (which would require InvokeRequired to be true) then we can call Invoke on the parent control/form to callback ourselves, but running on the UI thread this time.
             Label.Invoke(New SetLabelTextInvoker(AddressOf SetLabelText), Label, Text)
@@ -263,7 +263,7 @@ Public Class GUI
                             bytesRead = Stream_Source.Read(buffer, 0, buffer.Length)
                             Stream_Destination.Write(buffer, 0, bytesRead)
                             totalRead += bytesRead
-                            SetLabelText(lblStatus, "Copying ... " & Dateiname.ToString)
+                            SetLabelText(lblStatus, "Copying ... " & Dateiname)
                             Application.DoEvents()
                         Loop While llength <> totalRead
                         Dim InfoOrigin As System.IO.FileInfo
@@ -345,7 +345,7 @@ Public Class GUI
         Status.Enabled = False
         HasFinished = True
         lblWelcome.Text = "Finished!"
-        lblText.text = "Yep, everything is done! Have fun with " & Spielname & "!"
+        lblText.Text = "Yep, everything is done! Have fun with " & Spielname & "!"
     End Sub
 #End Region
 
