@@ -228,7 +228,11 @@ Public Class JobTests
         Dim Disc As String = NewFolder()
         Directory.CreateDirectory(Path.Combine(Disc, "OUTLAWS"))
         Start()
-        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Wow6432Node", False)
+        ' Mono keeps a key opened under a name with a trailing backslash, as the install opens them,
+        ' apart from the same key without it, and writes its new values out a few seconds later.
+        ' So an earlier install's values are written out first, and the key is deleted by that name.
+        Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Wow6432Node\LucasArts Entertainment Company\Outlaws\v1.0\", True)?.Flush()
+        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Wow6432Node\", False)
         Install(Disc, Path.Combine(NewFolder(), "Outlaws"))
         Answer("An error occurred during the installation process", DialogResult.OK)
         Assert.True(Ended())
