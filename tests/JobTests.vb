@@ -21,7 +21,7 @@ Public Class JobTests
 #Region "Start, window and art"
 
     <Fact>
-    Public Sub Job1_StartShowsSplashThenFadesInTheFilledWindow()
+    Public Sub StartShowsSplashThenFadesInTheFilledWindow()
         Start()
         Assert.True(SplashShown)
         Assert.True(OnUi(Function() Gui.Opacity >= 0.95))
@@ -52,7 +52,7 @@ Public Class JobTests
     End Function
 
     <Fact>
-    Public Sub Job2_DraggingWithTheLeftButtonMovesTheWindow()
+    Public Sub DraggingWithTheLeftButtonMovesTheWindow()
         Start()
         Assert.Equal(New Size(5, 2), Drag(MouseButtons.Left, 15, 12))
         ' Without a button the cursor moves alone.
@@ -60,7 +60,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job3_FolderAndExitPicturesSwapWhileHovered()
+    Public Sub FolderAndExitPicturesSwapWhileHovered()
         Start()
         Raise(Gui.imgOrdner, "OnMouseEnter", EventArgs.Empty)
         Raise(Gui.pbExit, "OnMouseEnter", EventArgs.Empty)
@@ -77,7 +77,7 @@ Public Class JobTests
 #Region "Free space, disc and target"
 
     <Fact>
-    Public Sub Job4_FreeSpaceIsPinkBelowAndGreenAboveTheSpaceTheGameNeeds()
+    Public Sub FreeSpaceIsPinkBelowAndGreenAboveTheSpaceTheGameNeeds()
         ' A drive of 16 Mb at a path as short as a drive letter, then grown to 2 Gb.
         Directory.CreateDirectory("/Q")
         Host("mount", "-t tmpfs -o size=16m /outlawsngi-drive /Q")
@@ -96,7 +96,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job4_ADriveThatIsNotThereIsNotAccessible()
+    Public Sub ADriveThatIsNotThereIsNotAccessible()
         Start()
         ' The default target, on a drive C: that this machine does not have.
         WaitFor(Function() OnUi(Function() Gui.lblSpeicher.Text) = "Drive is not accessible.")
@@ -104,7 +104,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job5_ADriveWithTheGameIsFoundAsTheDisc()
+    Public Sub ADriveWithTheGameIsFoundAsTheDisc()
         Dim Disc As String = NewFolder()
         Dim Drive As String = NewFolder()
         File.WriteAllText(Path.Combine(Disc, "OUTLAWS.EXE"), "game")
@@ -122,7 +122,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job5_WithoutADiscTheClickSaysNoneWasFound()
+    Public Sub WithoutADiscTheClickSaysNoneWasFound()
         Start()
         Raise(Gui.imgDisc, "OnClick", EventArgs.Empty)
         Answer("Couldn't find the Outlaws installation disc.", DialogResult.OK)
@@ -130,7 +130,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job6_TheTargetIsTypedOrPickedWithBrowseOrTheFolderPicture()
+    Public Sub TheTargetIsTypedOrPickedWithBrowseOrTheFolderPicture()
         Start()
         Ui(Sub() Gui.txtZiel.Text = "/tmp/olinstall")
         Assert.Equal("/tmp/olinstall", OnUi(Function() Gui.Zielverzeichnis))
@@ -151,7 +151,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job7_TheCheckBoxChoosesTheDesktopShortcut()
+    Public Sub TheCheckBoxChoosesTheDesktopShortcut()
         Start()
         Ui(Sub() Gui.lblDesktop.Checked = True)
         Assert.True(OnUi(Function() Gui.Verknüpfung))
@@ -175,7 +175,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job8_StartInstallsTheGameAndMakesTheChosenShortcuts()
+    Public Sub StartInstallsTheGameAndMakesTheChosenShortcuts()
         Dim Disc As String = NewFolder()
         Dim Target As String = Path.Combine(NewFolder(), "Outlaws")
         Dim Game As String = Path.Combine(Disc, "OUTLAWS")
@@ -224,7 +224,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job8_WithoutThe64BitRegistryTheInstallShowsAnErrorAndEnds()
+    Public Sub WithoutThe64BitRegistryTheInstallShowsAnErrorAndEnds()
         Dim Disc As String = NewFolder()
         Directory.CreateDirectory(Path.Combine(Disc, "OUTLAWS"))
         Start()
@@ -243,14 +243,14 @@ Public Class JobTests
 #Region "Exit and cancel"
 
     <Fact>
-    Public Sub Job9_TheExitPictureEndsTheProgramWhenSetupIsNotRunning()
+    Public Sub TheExitPictureEndsTheProgramWhenSetupIsNotRunning()
         Start()
         Raise(Gui.pbExit, "OnClick", EventArgs.Empty)
         Assert.True(Ended())
     End Sub
 
     <Fact>
-    Public Sub Job9_DuringSetupTheExitPictureAsksAndOnYesStopsTheCopyDeletesTheTargetAndEnds()
+    Public Sub DuringSetupTheExitPictureAsksAndOnYesStopsTheCopyDeletesTheTargetAndEnds()
         ' A game file of 4 Gb, more than the copy gets through during the test, onto a drive of 1 Gb.
         Dim Disc As String = NewFolder()
         Directory.CreateDirectory(Path.Combine(Disc, "OUTLAWS"))
@@ -292,7 +292,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job10_CancelAsksAndClosesTheWindowOnYes()
+    Public Sub CancelAsksAndClosesTheWindowOnYes()
         Start()
         Ui(Sub() Gui.btnCancel.PerformClick())
         Answer("Are you sure you want to cancel?", DialogResult.No)
