@@ -139,12 +139,7 @@ Public Class JobTests
             Dim Picked As String = NewFolder()
             Ui(Sub() Gui.Ordner.SelectedPath = Picked)
             Ui(Picker)
-            Dim Dialog As Form = Nothing
-            WaitFor(Function()
-                        Dialog = OpenForm(Function(Open) Open.GetType().Name = "DialogForm" AndAlso Open.Controls(0).IsHandleCreated)
-                        Return Dialog IsNot Nothing
-                    End Function)
-            Close(Dialog, DialogResult.OK)
+            Close(WaitForForm(Function(Open) Open.GetType().Name = "DialogForm" AndAlso Open.Controls(0).IsHandleCreated), DialogResult.OK)
             WaitFor(Function() OnUi(Function() Gui.txtZiel.Text) = Picked)
             Assert.Equal(Picked, OnUi(Function() Gui.Zielverzeichnis))
         Next
@@ -198,7 +193,7 @@ Public Class JobTests
             If Not WithShortcuts Then
                 ' Setup has not finished while its patch note is open. (The exit question is not shown
                 ' now: Mono's text drawing is not safe to use on two threads at once.)
-                WaitFor(Function() OpenForm(Function(Open) Open.GetType().Name = "MessageBoxForm") IsNot Nothing)
+                WaitForForm(Function(Open) Open.GetType().Name = "MessageBoxForm")
                 Assert.Equal("Hi " & Environment.UserName & "!", OnUi(Function() Gui.lblWelcome.Text))
             End If
             Answer("Extract the 'Patch.zip'", DialogResult.OK)

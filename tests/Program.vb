@@ -121,16 +121,23 @@ Module Program
     End Function
 
     ''' <summary>
+    ''' Waits until a form that Fits is open and returns it.
+    ''' </summary>
+    Public Function WaitForForm(ByVal Fits As Func(Of Form, Boolean)) As Form
+        Dim Found As Form = Nothing
+        WaitFor(Function()
+                    Found = OpenForm(Fits)
+                    Return Found IsNot Nothing
+                End Function)
+        Return Found
+    End Function
+
+    ''' <summary>
     ''' Waits for the open, unanswered message box whose text begins with Text and answers it.
     ''' </summary>
     Public Sub Answer(ByVal Text As String, ByVal Result As DialogResult)
-        Dim Box As Form = Nothing
-        WaitFor(Function()
-                    Box = OpenForm(Function(Open) Open.GetType().Name = "MessageBoxForm" AndAlso Open.Controls(0).IsHandleCreated AndAlso Open.DialogResult = DialogResult.None AndAlso
-                        CStr(Open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Open)).StartsWith(Text))
-                    Return Box IsNot Nothing
-                End Function)
-        Close(Box, Result)
+        Close(WaitForForm(Function(Open) Open.GetType().Name = "MessageBoxForm" AndAlso Open.Controls(0).IsHandleCreated AndAlso Open.DialogResult = DialogResult.None AndAlso
+                              CStr(Open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Open)).StartsWith(Text)), Result)
     End Sub
 
     ''' <summary>
